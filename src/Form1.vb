@@ -29,7 +29,7 @@ Public Class Form1
     Dim tate As Integer
     Dim yoko As Integer
     ''' <summary>
-    ''' Number of the player's discs, counted only when the computer has no legal move.
+    ''' Number of the player's discs, counted at the end of every turn.
     ''' </summary>
     Dim fin1 As Integer
     ''' <summary>
@@ -37,7 +37,8 @@ Public Class Form1
     ''' </summary>
     Dim fin2 As Integer
     ''' <summary>
-    ''' Discs placed through PictureBox1_Click: one per player move and one per computer move.
+    ''' Discs placed after the starting four: one per player move and one per computer move, the
+    ''' computer's opening in Button2_Click included.
     ''' Button2_Click resets it to 0.
     ''' </summary>
     Dim count As Integer
@@ -215,6 +216,7 @@ Public Class Form1
             TextBox3.Text = "あなたは後手(白)です。"
             computer = 1
             player = 2
+            count = count + 1
 
             ' Picks one of 0 to 3. Each branch below is one of black's four legal first moves: it
             ' places a black disc and flips the single white disc it outflanks.
@@ -224,7 +226,6 @@ Public Class Form1
                 ' (13,14).
                 a(13, 12) = 1
                 a(13, 13) = 1
-                ' This opening is made outside the click handler and does not add to count.
                 System.Threading.Thread.Sleep(500)
                 g.FillEllipse(Brushes.Black, 310, 210, 80, 80)
                 g.FillEllipse(Brushes.Black, 310, 310, 80, 80)
@@ -331,8 +332,9 @@ Public Class Form1
         ' Debug trace of the clicked cell indices.
         Trace.WriteLine(j & " " & k)
 
-        ' A 0 index means the click fell on a grid line or off the board.
-        If j = 0 Or k = 0 Then
+        ' A 0 index means the click fell on a grid line or off the board. A taken square is
+        ' refused here too, before any scan can flip a disc.
+        If j = 0 Or k = 0 Or a(j, k) <> 5 Then
             TextBox3.Text = "ここに置くことはできません。"
             Exit Sub
         End If
@@ -2025,9 +2027,9 @@ Public Class Form1
                     Trace.WriteLine("")
                 Next
                 Trace.WriteLine("")
-            Else
-                ' The computer has no legal move: count each side's discs to decide between a pass
-                ' and the end of the game.
+            End If
+                ' Whether or not the computer moved, count each side's discs to decide between the
+                ' end of the game, a computer pass and the next turn.
                 fin1 = 0
                 fin2 = 0
                 For y = 11 To 16 Step 1
@@ -2048,9 +2050,9 @@ Public Class Form1
 
                 ' 32 counted placements fill the 36 squares beyond the 4 starting discs.
                 If count = 32 Then
-                    If fin1 > 13 Then
+                    If fin1 > 18 Then
                         TextBox3.Text = "あなたの勝ちです。"
-                    ElseIf fin1 = 13 Then
+                    ElseIf fin1 = 18 Then
                         TextBox3.Text = "引き分けです。"
                     Else
                         TextBox3.Text = "コンピューターの勝ちです。"
@@ -2062,17 +2064,15 @@ Public Class Form1
                         TextBox3.Text = "コンピューターの勝ちです。"
                     ElseIf fin2 = 0 Then
                         TextBox3.Text = "あなたの勝ちです。"
-                    Else
-                        ' Otherwise the computer passes. The board keeps the player's last move,
-                        ' and the next click is the player's next move.
+                    ElseIf bunsi = 0 Then
+                        ' Otherwise, with no move of its own, the computer passes. The board keeps
+                        ' the player's last move, and the next click is the player's next move.
                         TextBox3.Text = "パス...(computer)"
                     End If
                 End If
-            End If
 
         Else
-            ' Reached when no direction flipped or the clicked square was already taken. The
-            ' computer does not move.
+            ' Reached when no direction flipped. The computer does not move.
             TextBox3.Text = "ここに置くことはできません。"
         End If
 

@@ -83,6 +83,7 @@ Public Class Form1Tests
                 Assert.Equal(Opening, Board())
             Else
                 Assert.Equal("あなたは後手(白)です。", Message())
+                Assert.Equal(1, Field("count").GetValue(form))
                 Assert.Contains(Board(), {
                     "555555/551555/551155/551255/555555/555555",
                     "555555/555555/511155/551255/555555/555555",
@@ -136,5 +137,38 @@ Public Class Form1Tests
         StartAsBlack("511255/555555/521115/255155/155525/555555")
         ClickCell(6, 6)
         Assert.Equal("222255/555555/521115/255155/155515/555551", Board())
+    End Sub
+
+    <Fact>
+    Public Sub RefusedClickOnATakenSquareOrBeforeTheFirstStartChangesNothing()
+        ClickCell(2, 2)
+        Assert.Equal("ここに置くことはできません。", Message())
+        Assert.Equal("/////", Board())
+        StartAsBlack("121555/555555/552155/551255/555555/555555")
+        ClickCell(3, 1)
+        Assert.Equal("ここに置くことはできません。", Message())
+        Assert.Equal("121555/555555/552155/551255/555555/555555", Board())
+    End Sub
+
+    <Fact>
+    Public Sub ResultShowsRightAfterTheComputersMoveEndsTheGame()
+        StartAsBlack("521111/111111/111111/111111/111111/111215", 30)
+        ClickCell(1, 1)
+        Assert.Equal("111111/111111/111111/111111/111111/111222", Board())
+        Assert.Equal("あなたの勝ちです。", Message())
+        StartAsBlack("252525/511155/215225/511555/252515/555552")
+        ClickCell(4, 4)
+        Assert.Equal("252525/522255/222225/522255/252525/555552", Board())
+        Assert.Equal("コンピューターの勝ちです。", Message())
+    End Sub
+
+    <Fact>
+    Public Sub FullBoardIsJudgedAgainstEighteenDiscs()
+        StartAsBlack("521111/111111/111222/222222/222222/222222", 31)
+        ClickCell(1, 1)
+        Assert.Equal("コンピューターの勝ちです。", Message())
+        StartAsBlack("521111/111111/111111/222222/222222/222222", 31)
+        ClickCell(1, 1)
+        Assert.Equal("引き分けです。", Message())
     End Sub
 End Class
