@@ -63,9 +63,12 @@ Public Class Form1
         Dim g As Graphics
 
 
-        ' Drawing goes straight onto the control through this Graphics and is not stored in
-        ' PictureBox1.Image.
-        g = PictureBox1.CreateGraphics()
+        ' Drawing goes into the bitmap held in PictureBox1.Image, which the control paints again
+        ' whenever the window is shown, restored or uncovered.
+        If PictureBox1.Image Is Nothing Then
+            PictureBox1.Image = New Bitmap(PictureBox1.Width, PictureBox1.Height)
+        End If
+        g = Graphics.FromImage(PictureBox1.Image)
 
         Dim i As Integer
         Dim j As Integer
@@ -211,7 +214,9 @@ Public Class Form1
 
         Else
             ' The computer takes black and moves first. This pause, and the ones before each
-            ' opening disc, block the UI thread for their whole length.
+            ' opening disc, block the UI thread for their whole length, so the board is shown
+            ' before it.
+            PictureBox1.Refresh()
             System.Threading.Thread.Sleep(1000)
             TextBox3.Text = "あなたは後手(白)です。"
             computer = 1
@@ -252,14 +257,18 @@ Public Class Form1
                 g.FillEllipse(Brushes.Black, 410, 410, 80, 80)
             End If
         End If
+        PictureBox1.Invalidate()
+        g.Dispose()
+        myFont.Dispose()
 
     End Sub
 
     ''' <summary>
     ''' One full turn. The clicked square becomes the player's move if it outflanks at least one
-    ''' computer disc. The computer then scans every empty square, picks its reply by weight and
-    ''' then by discs flipped, and plays it. If it has no move, the handler reports a pass or the
-    ''' result instead.
+    ''' computer disc. When no empty square would, any click on an empty square is the player's
+    ''' pass. The computer then scans every empty square, picks its reply by weight and then by
+    ''' discs flipped, and plays it. If it has no move, the handler reports a pass or the result
+    ''' instead.
     ''' </summary>
     Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles PictureBox1.Click
         Dim i As Integer
@@ -280,6 +289,7 @@ Public Class Form1
         Dim a1(27, 27)
         Dim b1(27, 27)
         Dim bunsi As Integer
+        Dim pass As Boolean
         Dim aa As Point
         Dim bb As Point
         Dim g As Graphics
@@ -289,7 +299,6 @@ Public Class Form1
         ' coordinates. The PictureBox's own offset is removed next.
         aa = Cursor.Position
         bb = Me.PointToClient(aa)
-        g = PictureBox1.CreateGraphics()
 
         ' 112 is the PictureBox left edge 12 plus the board margin 100; 111 is its top edge 11
         ' plus 100. So dx and dy are measured from the board's top-left corner. For example,
@@ -338,6 +347,8 @@ Public Class Form1
             TextBox3.Text = "ここに置くことはできません。"
             Exit Sub
         End If
+        ' Discs are drawn into the board bitmap that Button2_Click made.
+        g = Graphics.FromImage(PictureBox1.Image)
 
         TextBox3.Text = ""
         ' saikyou1 starts at -100, below the lowest weight of -15, so the first legal computer
@@ -769,10 +780,33 @@ Public Class Form1
             End If
         End If
 
+        ' A click that flips nothing is the player's pass when no empty square outflanks a run of
+        ' computer discs in any direction. dx and dy are reused here as the step of a direction
+        ' and p as the distance along it.
+        pass = False
+        If bunsi = 0 Then
+            pass = True
+            For y = 11 To 16 Step 1
+                For i = 11 To 16 Step 1
+                    For dx = -1 To 1 Step 1
+                        For dy = -1 To 1 Step 1
+                            p = 1
+                            Do While a(y, i) = 5 And a(y + p * dx, i + p * dy) = computer
+                                p = p + 1
+                            Loop
+                            If p > 1 And a(y + p * dx, i + p * dy) = player Then
+                                pass = False
+                            End If
+                        Next
+                    Next
+                Next
+            Next
+        End If
+
         ' The rest of the turn runs only when some direction flipped and the clicked square is
-        ' still empty. Otherwise the final Else reports an invalid square and the computer does
-        ' not move.
-        If bunsi > 0 And a(j, k) = 5 Then
+        ' still empty, or when the player passes. Otherwise the final Else reports an invalid
+        ' square and the computer does not move.
+        If bunsi > 0 And a(j, k) = 5 Or pass Then
             ' The same eight scans again. Any direction that flipped in the pass above now starts
             ' with a player disc next to the clicked square, so it does not match a second time.
             If a(j - 1, k) = computer Then
@@ -1156,6 +1190,8 @@ Public Class Form1
                 Else
                     g.FillEllipse(Brushes.White, (j - 11) * 100 + 110, (k - 11) * 100 + 110, 80, 80)
                 End If
+            Else
+                TextBox3.Text = "パス...(player)"
             End If
 
             ' Debug dump of the board after the player's move: one trace line per screen row,
@@ -1169,7 +1205,8 @@ Public Class Form1
             Next
 
             ' A one-second pause between the player's move and the computer's reply. The UI thread
-            ' is blocked throughout.
+            ' is blocked throughout, so the player's move is shown before it.
+            PictureBox1.Refresh()
             System.Threading.Thread.Sleep(1000)
 
             ' bunsi now counts the computer's legal (square, direction) pairs on the board left by
@@ -2048,11 +2085,12 @@ Public Class Form1
                     Next
                 Next
 
-                ' 32 counted placements fill the 36 squares beyond the 4 starting discs.
-                If count = 32 Then
-                    If fin1 > 18 Then
+                ' 32 counted placements fill the 36 squares beyond the 4 starting discs. The game
+                ' also ends when the player passed and the computer has no move either.
+                If count = 32 Or pass And bunsi = 0 Then
+                    If fin1 > fin2 Then
                         TextBox3.Text = "あなたの勝ちです。"
-                    ElseIf fin1 = 18 Then
+                    ElseIf fin1 = fin2 Then
                         TextBox3.Text = "引き分けです。"
                     Else
                         TextBox3.Text = "コンピューターの勝ちです。"
@@ -2072,9 +2110,12 @@ Public Class Form1
                 End If
 
         Else
-            ' Reached when no direction flipped. The computer does not move.
+            ' Reached when no direction flipped but the player has a move elsewhere. The computer
+            ' does not move.
             TextBox3.Text = "ここに置くことはできません。"
         End If
+        PictureBox1.Invalidate()
+        g.Dispose()
 
     End Sub
 

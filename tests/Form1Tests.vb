@@ -117,11 +117,36 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub ComputerPassesWhenItHasNoMove()
+    Public Sub ASideWithNoMovePassesAndTheGameEndsWhenNeitherHasOne()
         StartAsBlack("521555/555555/555555/555555/555555/555552")
         ClickCell(1, 1)
         Assert.Equal("パス...(computer)", Message())
         Assert.Equal("111555/555555/555555/555555/555555/555552", Board())
+        ClickCell(4, 4)
+        Assert.Equal("あなたの勝ちです。", Message())
+        Assert.Equal("111555/555555/555555/555555/555555/555552", Board())
+        StartAsBlack("211555/555555/555555/555555/555555/555551")
+        ClickCell(6, 5)
+        Assert.Equal("パス...(player)", Message())
+        Assert.Equal("222255/555555/555555/555555/555555/555551", Board())
+    End Sub
+
+    <Fact>
+    Public Sub RepaintShowsTheBoardAsPlayed()
+        Do
+            Handle("Button2_Click")
+        Loop Until Field("player").GetValue(form) = 1
+        ClickCell(3, 2)
+        Dim box = form.Controls("PictureBox1")
+        Dim shot As New Bitmap(box.Width, box.Height)
+        box.DrawToBitmap(shot, New Rectangle(0, 0, box.Width, box.Height))
+        Dim colours = New Dictionary(Of Integer, Color) From {{1, Color.Black}, {2, Color.White}, {5, Color.Green}}
+        Dim a = Field("a").GetValue(form)
+        For r = 1 To 6
+            For c = 1 To 6
+                Assert.Equal(colours(a(c + 10, r + 10)).ToArgb(), shot.GetPixel(c * 100 + 50, r * 100 + 50).ToArgb())
+            Next
+        Next
     End Sub
 
     <Fact>
