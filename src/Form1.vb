@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Form1 runs the whole game: board state lives in the form's fields and every disc is drawn
-''' straight onto PictureBox1. One board click plays a full turn, the player's move followed by the
+''' into PictureBox1's bitmap. One board click plays a full turn, the player's move followed by the
 ''' computer's reply, a computer pass or the final result.
 ''' </summary>
 Public Class Form1
@@ -807,7 +807,7 @@ Public Class Form1
         ' still empty, or when the player passes. Otherwise the final Else reports an invalid
         ' square and the computer does not move.
         If bunsi > 0 And a(j, k) = 5 Or pass Then
-            ' The same eight scans again. Any direction that flipped in the pass above now starts
+            ' The same eight scans again. Any direction that flipped in the scans above now starts
             ' with a player disc next to the clicked square, so it does not match a second time.
             If a(j - 1, k) = computer Then
                 If a(j - 2, k) = computer Then
