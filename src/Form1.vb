@@ -2065,49 +2065,49 @@ Public Class Form1
                 Next
                 Trace.WriteLine("")
             End If
-                ' Whether or not the computer moved, count each side's discs to decide between the
-                ' end of the game, a computer pass and the next turn.
-                fin1 = 0
-                fin2 = 0
-                For y = 11 To 16 Step 1
-                    For i = 11 To 16 Step 1
-                        If a(y, i) = player Then
-                            fin1 = fin1 + 1
-                        End If
-                    Next
-                Next
-
-                For y = 11 To 16 Step 1
-                    For i = 11 To 16 Step 1
-                        If a(y, i) = computer Then
-                            fin2 = fin2 + 1
-                        End If
-                    Next
-                Next
-
-                ' 32 counted placements fill the 36 squares beyond the 4 starting discs. The game
-                ' also ends when the player passed and the computer has no move either.
-                If count = 32 Or pass And bunsi = 0 Then
-                    If fin1 > fin2 Then
-                        TextBox3.Text = "あなたの勝ちです。"
-                    ElseIf fin1 = fin2 Then
-                        TextBox3.Text = "引き分けです。"
-                    Else
-                        TextBox3.Text = "コンピューターの勝ちです。"
+            ' Whether or not the computer moved, count each side's discs to decide between the
+            ' end of the game, a computer pass and the next turn.
+            fin1 = 0
+            fin2 = 0
+            For y = 11 To 16 Step 1
+                For i = 11 To 16 Step 1
+                    If a(y, i) = player Then
+                        fin1 = fin1 + 1
                     End If
+                Next
+            Next
+
+            For y = 11 To 16 Step 1
+                For i = 11 To 16 Step 1
+                    If a(y, i) = computer Then
+                        fin2 = fin2 + 1
+                    End If
+                Next
+            Next
+
+            ' 32 counted placements fill the 36 squares beyond the 4 starting discs. The game
+            ' also ends when the player passed and the computer has no move either.
+            If count = 32 Or pass And bunsi = 0 Then
+                If fin1 > fin2 Then
+                    TextBox3.Text = "あなたの勝ちです。"
+                ElseIf fin1 = fin2 Then
+                    TextBox3.Text = "引き分けです。"
                 Else
-                    ' The board is not full. If one side has no discs left, the game is over and
-                    ' the other side wins.
-                    If fin1 = 0 Then
-                        TextBox3.Text = "コンピューターの勝ちです。"
-                    ElseIf fin2 = 0 Then
-                        TextBox3.Text = "あなたの勝ちです。"
-                    ElseIf bunsi = 0 Then
-                        ' Otherwise, with no move of its own, the computer passes. The board keeps
-                        ' the player's last move, and the next click is the player's next move.
-                        TextBox3.Text = "パス...(computer)"
-                    End If
+                    TextBox3.Text = "コンピューターの勝ちです。"
                 End If
+            Else
+                ' The board is not full. If one side has no discs left, the game is over and
+                ' the other side wins.
+                If fin1 = 0 Then
+                    TextBox3.Text = "コンピューターの勝ちです。"
+                ElseIf fin2 = 0 Then
+                    TextBox3.Text = "あなたの勝ちです。"
+                ElseIf bunsi = 0 Then
+                    ' Otherwise, with no move of its own, the computer passes. The board keeps
+                    ' the player's last move, and the next click is the player's next move.
+                    TextBox3.Text = "パス...(computer)"
+                End If
+            End If
 
         Else
             ' Reached when no direction flipped but the player has a move elsewhere. The computer
