@@ -71,7 +71,6 @@ Public Class Form1
         g = Graphics.FromImage(PictureBox1.Image)
 
         Dim i As Integer
-        Dim j As Integer
 
         ' A new game starts with no counted placements and an empty message box.
         count = 0
