@@ -802,10 +802,9 @@ Public Class Form1
             Next
         End If
 
-        ' The rest of the turn runs only when some direction flipped and the clicked square is
-        ' still empty, or when the player passes. Otherwise the final Else reports an invalid
-        ' square and the computer does not move.
-        If bunsi > 0 And a(j, k) = 5 Or pass Then
+        ' The rest of the turn runs only when some direction flipped, or when the player passes.
+        ' Otherwise the final Else reports an invalid square and the computer does not move.
+        If bunsi > 0 Or pass Then
             ' The same eight scans again. Any direction that flipped in the scans above now starts
             ' with a player disc next to the clicked square, so it does not match a second time.
             If a(j - 1, k) = computer Then
@@ -1180,7 +1179,7 @@ Public Class Form1
 
             ' Places the player's disc only after all flips. The move counts toward the 32
             ' placements that fill the board.
-            If bunsi > 0 And a(j, k) = 5 Then
+            If bunsi > 0 Then
                 count = count + 1
 
                 a(j, k) = player
